@@ -549,7 +549,7 @@ Public Module MdlMain
         Get_SYRINEX_InI = MySearch
     End Function
 
-    Public Function Get_InI(lpAppName As String, lpKeyName As String, LPDefault As String, Optional NewIniPath As String = "") As String
+    Public Function Get_InI(lpAppName As String, lpKeyName As String, Optional LPDefault As String = "", Optional NewIniPath As String = "") As String
         Dim INI As INIDatei = New INIDatei
         If NewIniPath <> "" Then
             INI.Pfad = NewIniPath
