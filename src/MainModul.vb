@@ -109,6 +109,7 @@ Public Module MainModul
         '------------------------------
 		LogFileName = AddBackslash(pfadtext, "\") & "error.txt"
 		UpdateLogFileName = AddBackslash(pfadtext, "\") & "update.txt"
+		IniFileUpdate = AddBackslash(pfadtext, "\") & PKtName & ".ini"
 
 
         If IsExecutedInIDE() Then
