@@ -339,6 +339,10 @@ Public Class FrmDataBase
 		End If
 	End Sub
 
+	Private Sub AnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnzeigenToolStripMenuItem.Click
+		Me.Show()
+	End Sub
+
 	Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
 		TestControlInput()
 	End Sub

@@ -12,9 +12,11 @@ Public Class FrmDatenbankViewer
 
     ''' <summary>
     ''' Wraps a name in square brackets and doubles any closing bracket inside it, so "a]b" becomes
-    ''' "[a]]b]" and the name cannot end the bracket early.
+    ''' "[a]]b]" and the name cannot end the bracket early. On MySQL (server type 1) backticks
+    ''' take their place, and a backtick inside is doubled the same way.
     ''' </summary>
     Private Function QuoteIdentifier(ByVal name As String) As String
+        If Get_ServerTyp() <> 0 Then Return "`" & Replace(name, "`", "``") & "`"
         Return "[" & Replace(name, "]", "]]") & "]"
     End Function
 
@@ -110,10 +112,10 @@ Public Class FrmDatenbankViewer
     End Function
 
     ''' <summary>
-    ''' Builds the SELECT for the chosen table. Only server type 0 produces SQL, and every other
-    ''' type returns "". Example: table "kunden", Anzahl "100", field 1 text filter "M*" on Name,
-    ''' sort 1 ascending gives "Select Top 100 * from [kunden] WHERE (([Name] Like ?)) ORDER BY
-    ''' [Name] ASC".
+    ''' Builds the SELECT for the chosen table. Example: table "kunden", Anzahl "100", field 1 text
+    ''' filter "M*" on Name, sort 1 ascending gives "Select Top 100 * from [kunden] WHERE (([Name]
+    ''' Like ?)) ORDER BY [Name] ASC" on SQL Server, and on MySQL (every other type) "Select * from
+    ''' `kunden` WHERE ((`Name` Like ?)) ORDER BY `Name` ASC LIMIT 100".
     ''' </summary>
     Private Function Generate_SQL_String() As String
         Dim SqlString As String
@@ -136,6 +138,9 @@ Public Class FrmDatenbankViewer
                 Else
                     SqlString = "Select * from [" & Replace(ComboBox1.Text, "]", "]]") & "]"
                 End If
+            Else                            'MySQL
+                SqlString = "Select * from " & QuoteIdentifier(ComboBox1.Text)
+            End If
 
                 'Kriterien setzen wenn vorhanden
                 MyFilter = AppendMyText(MyFilter, Get_MyFilter(CmbField1, TxtFilter1), " AND ")
@@ -158,10 +163,12 @@ Public Class FrmDatenbankViewer
                     SqlString = SqlString & " ORDER BY " & MySort
                 End If
 
+                ' MySQL limits the rows at the end of the statement; "Alle" sets no limit.
+                If CDbl(CStr(Get_ServerTyp())) <> 0 And IsNumeric(ComboBox2.Text) Then
+                    SqlString = SqlString & " LIMIT " & ComboBox2.Text
+                End If
+
                 Generate_SQL_String = SqlString
-            Else                            'MySQL
-                Generate_SQL_String = ""
-            End If
 
         Catch ex As Exception
             Generate_SQL_String = ""
@@ -790,6 +797,10 @@ Public Class FrmDatenbankViewer
                 e.Cancel = True
             End If
         End If
+    End Sub
+
+    Private Sub BeendenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BeendenToolStripMenuItem.Click
+        Me.Close()
     End Sub
 
     Private Sub HellToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HellToolStripMenuItem.Click

@@ -30,8 +30,8 @@ Public Module MainModul
         secretPhase = "AFR-" & HDDSerial
 
 
-        If commandLineArgs.Count() > 1 Then
-            For u = 1 To commandLineArgs.Count - 1
+        If commandLineArgs.Count() > 0 Then
+            For u = 0 To commandLineArgs.Count - 1
                 If LCase(commandLineArgs(u)) = "/timer" Then
                     StartTimerOnStart = True
                 ElseIf LCase(commandLineArgs(u)) = "/min" Then

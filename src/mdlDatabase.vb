@@ -218,7 +218,7 @@ Module mdlDatabase
                 sComputerName = "localhost"
             End If
 
-            SyncServer = Get_InI("Database", "Server", sComputerName, "nur dann ausf√ºllen, wenn ein anderer Server als der standart Server benutzt werden soll")
+            SyncServer = Get_InI("Database", "Server", sComputerName, "")
             SyncDatabase = Get_InI("Database", "Datenbank", "SYRINEX_WAWI_DB", "")
             SyncDatabasePort = Get_InI("Database", "Port", "", "")
             SyncDatabaseUser = Get_InI("Database", "Benutzername", "", "")
