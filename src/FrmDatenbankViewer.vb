@@ -9,6 +9,8 @@ Public Class FrmDatenbankViewer
     Public _invisibleColumns As List(Of String) = New List(Of String)
     Public Loading As Boolean
     Private ReadOnly _filterValues As New List(Of String)
+    ' Set before Application.Exit, which raises Closing for this form once more under Mono.
+    Private _beendet As Boolean
 
     ''' <summary>
     ''' Wraps a name in square brackets and doubles any closing bracket inside it, so "a]b" becomes
@@ -758,6 +760,7 @@ Public Class FrmDatenbankViewer
     End Sub
 
     Private Sub FrmDatenbankViewer_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
+        If _beendet Then Exit Sub
 
         If UpdateMyVersion Then
             ' The position is not saved while the form is minimized, because Windows then reports
@@ -776,6 +779,7 @@ Public Class FrmDatenbankViewer
                 End If
             Next
 
+            _beendet = True
             Application.Exit()
         Else
             ' Without UpdateMyVersion the user must confirm. Answering No cancels the close.
@@ -792,6 +796,7 @@ Public Class FrmDatenbankViewer
                     End If
                 Next
 
+                _beendet = True
                 Application.Exit()
             Else
                 e.Cancel = True
