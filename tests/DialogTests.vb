@@ -35,11 +35,15 @@ Public Class DialogTests
         Assert.Equal("Verfügbare Version: 1.1.0.0", frm.Label2.Text)
         Assert.True(frm.Button1.Enabled)
 
-        Dim update As New AutoUpdate
-        Assert.True(update.PruefeVersion())
-        Dim setup As String = update.LadeSetup()
+        Dim setup As String = Path.Combine(Path.GetTempPath(), "SYRINEX-Reporter-Setup.exe")
+        File_Delete(setup)
+        Dim viewer As FrmDatenbankViewer = FenneVex.My.MyProject.Forms.FrmDatenbankViewer
+        viewer.Show()
+        frm.Button1.PerformClick()
         Assert.Equal(File.ReadAllBytes(Path.Combine(Programm.Stubs, "update", "SYRINEX-Reporter-Setup.exe")), File.ReadAllBytes(setup))
-        frm.Close()
+        Assert.True(UpdateMyVersion)
+        Assert.False(frm.Visible)
+        Assert.False(viewer.Visible)
     End Sub
 
     <Fact>

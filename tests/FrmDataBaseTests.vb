@@ -33,7 +33,7 @@ Public Class FrmDataBaseTests
         frm.Button1.PerformClick()
         Assert.True(FenneVex.My.MyProject.Forms.FrmDatenbankViewer.Visible)
         Assert.False(frm.Visible)
-        FenneVex.My.MyProject.Forms.FrmDatenbankViewer.Hide()
+        FenneVex.My.MyProject.Forms.FrmDatenbankViewer.Dispose()
     End Sub
 
     <Fact>

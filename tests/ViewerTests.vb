@@ -37,14 +37,14 @@ Public Class ViewerTests
         Assert.Equal({"Bitte wählen", "Artikel", "Bezeichnung", "Preis", "Aktiv", "Angelegt"}, Einträge(frm.CmbField1))
         Assert.IsType(Of MyListItem)(frm.CmbField1.Items(1))
         Assert.Equal({"Schlauch 10 m", "Schraubendreher", "Schraube M6"}, Zeilen(frm).Select(Function(r) r.Cells("Bezeichnung").Value.ToString))
-        frm.Hide()
+        frm.Dispose()
 
         Dim wieder As FrmDatenbankViewer = Viewer()
         Assert.Equal("artikel", wieder.ComboBox1.Text)
         Assert.Equal("Bezeichnung", wieder.CmbField1.Text)
         Assert.Equal("Absteigend", wieder.CmbSort2.Text)
         Assert.Equal("Sch*", wieder.TxtFilter1.Text)
-        wieder.Hide()
+        wieder.Dispose()
     End Sub
 
     <Fact>
@@ -83,7 +83,7 @@ Public Class ViewerTests
         Dim inhalt As String = File.ReadAllText(projekt)
         Assert.Contains("Table=artikel", inhalt)
         Assert.Contains("Column=""Bezeichnung""|artikel.Bezeichnung|", inhalt)
-        frm.Hide()
+        frm.Dispose()
     End Sub
 
     <Fact>
@@ -102,7 +102,7 @@ Public Class ViewerTests
         Assert.StartsWith("Artikel" & vbTab & "Bezeichnung" & vbTab & "Preis", zeilen(0))
         Assert.StartsWith("1003" & vbTab & "Schlauch 10 m", zeilen(1))
         Assert.StartsWith("1001" & vbTab & "Schraube M6", zeilen(3))
-        frm.Hide()
+        frm.Dispose()
     End Sub
 
     <Fact>
@@ -112,7 +112,7 @@ Public Class ViewerTests
         frm.DunkelToolStripMenuItem.PerformClick()
         Assert.Equal("1", Get_InI("Settings", "ColorMode", "", ""))
         Assert.Equal(DarkFormColor, frm.BackColor)
-        frm.Hide()
+        frm.Dispose()
 
         ColorModus = 0
         Dim wieder As FrmDatenbankViewer = Viewer()
@@ -120,7 +120,7 @@ Public Class ViewerTests
         Assert.Equal(DarkFormColor, wieder.BackColor)
         wieder.HellToolStripMenuItem.PerformClick()
         Assert.Equal(LightFormColor, wieder.BackColor)
-        wieder.Hide()
+        wieder.Dispose()
     End Sub
 
     <Fact>
@@ -131,7 +131,7 @@ Public Class ViewerTests
         Assert.EndsWith("(Trial)", frm.Text)
         Assert.True(TrialModus)
         Assert.True(frm.SeriennummerEingebenToolStripMenuItem.Enabled)
-        frm.Hide()
+        frm.Dispose()
     End Sub
 
     <Fact>
