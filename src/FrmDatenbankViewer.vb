@@ -98,7 +98,7 @@ Public Class FrmDatenbankViewer
     Private Function Get_MySort(ByVal cmb As ComboBox, ByVal cmbFields As ComboBox) As String
         Get_MySort = ""
         Try
-            If cmb.Text <> "Bitte wählen" Then
+            If cmbFields.Text <> "Bitte wählen" Then
                 Select Case cmb.SelectedIndex
                     Case 0 'nicht sortieren
                     Case 1 'aufsteigend

@@ -71,6 +71,13 @@ Public Class ViewerTests
         frm.ComboBox2.Items.Add("Alle")
         frm.ComboBox2.SelectedIndex = 1
         Assert.Equal("Select * from `kunden` WHERE ((`Name` Like ?) AND (`Preis` = 3.5)) ORDER BY `Name` ASC", erzeuge.Invoke(frm, Nothing))
+        ' A sort beside an unchosen field adds no ORDER BY.
+        frm.CmbField3.Items.Add(New MyListItem("Bitte wählen", 0))
+        frm.CmbField3.SelectedIndex = 0
+        frm.CmbSort3.Items.AddRange({"Nicht sortiert", "Aufsteigend", "Absteigend"})
+        frm.CmbSort3.SelectedIndex = 2
+        frm.CmbSort1.SelectedIndex = 0
+        Assert.Equal("Select * from `kunden` WHERE ((`Name` Like ?) AND (`Preis` = 3.5))", erzeuge.Invoke(frm, Nothing))
         frm.Dispose()
     End Sub
 
