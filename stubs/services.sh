@@ -38,6 +38,10 @@ fi
 if mysqladmin ping >/dev/null 2>&1; then
   echo "services: MariaDB already running"
 else
+  # A server of an earlier run may still be ending; its pid file would make mysqld_safe quit.
+  pkill -x mariadbd || true
+  for _ in $(seq 30); do pgrep -x mariadbd >/dev/null || break; sleep 1; done
+  rm -f /run/mysqld/mysqld.pid
   install -d -o mysql -g mysql /run/mysqld
   setsid mysqld_safe </dev/null >/tmp/services-mysqld.log 2>&1 &
   for _ in $(seq 60); do mysqladmin ping >/dev/null 2>&1 && break; sleep 1; done
