@@ -39,8 +39,10 @@ if mysqladmin ping >/dev/null 2>&1; then
   echo "services: MariaDB already running"
 else
   # A server of an earlier run may still be ending; its pid file would make mysqld_safe quit.
-  pkill -x mariadbd || true
-  for _ in $(seq 30); do pgrep -x mariadbd >/dev/null || break; sleep 1; done
+  pid=$(cat /run/mysqld/mysqld.pid 2>/dev/null || true)
+  if [ -n "$pid" ] && kill "$pid" 2>/dev/null; then
+    for _ in $(seq 30); do kill -0 "$pid" 2>/dev/null || break; sleep 1; done
+  fi
   rm -f /run/mysqld/mysqld.pid
   install -d -o mysql -g mysql /run/mysqld
   setsid mysqld_safe </dev/null >/tmp/services-mysqld.log 2>&1 &
