@@ -44,7 +44,7 @@ Public Module MainModul
                     MasterMind = True
                 ElseIf InStr(LCase(commandLineArgs(u)), "/limit=") > 0 Then
                     myArray = Split(LCase(commandLineArgs(u)), "=")
-                    If UBound(myArray) = 1 Then
+                    If UBound(myArray) = 1 AndAlso IsNumeric(myArray(1)) Then
                         Limittext = (myArray(1))
                         DemoLimit = CInt(Limittext)
                     End If
@@ -94,13 +94,13 @@ Public Module MainModul
             pfadtext = Application.StartupPath
         End If
 
-        If File.Exists(AddBackslash(pfadtext, "\") & "system.ini") = True Then
+        If File.Exists(AddBackslash(pfadtext, "\") & "system.ini") = True And File.Exists(AddBackslash(pfadtext, "\") & "system.atd") = False Then
             System.IO.File.Move(AddBackslash(pfadtext, "\") & "system.ini", AddBackslash(pfadtext, "\") & "system.atd")
         End If
         IniFileName = AddBackslash(pfadtext, "\") & "system.atd"
 
 
-        If File.Exists(AddBackslash(pfadtext, "\") & "myafs.ini") = True Then
+        If File.Exists(AddBackslash(pfadtext, "\") & "myafs.ini") = True And File.Exists(AddBackslash(pfadtext, "\") & "myafs.atd") = False Then
             System.IO.File.Move(AddBackslash(pfadtext, "\") & "myafs.ini", AddBackslash(pfadtext, "\") & "myafs.atd")
         End If
         IniFileSYRINEX = AddBackslash(pfadtext, "\") & "myafs.atd"

@@ -68,11 +68,12 @@ Public Module MdlMain
             MyPath(5) = AddBackslash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "\")
             MyPath(6) = AddBackslash(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "\")
 
-            ' In each folder an old file under OldFileName is first renamed to DateiName, so a
-            ' renamed file is found in the same pass. With an empty OldFileName the tested path is
-            ' the folder itself, which File.Exists reports as False, so nothing is moved.
+            ' In each folder an old file under OldFileName is first renamed to DateiName, unless a
+            ' file of that name is already there, so a renamed file is found in the same pass. With
+            ' an empty OldFileName the tested path is the folder itself, which File.Exists reports
+            ' as False, so nothing is moved.
             For Each SearchFolder In MyPath
-                If File.Exists(AddBackslash(SearchFolder, "\") & OldFileName) Then
+                If File.Exists(AddBackslash(SearchFolder, "\") & OldFileName) And Not File.Exists(AddBackslash(SearchFolder, "\") & DateiName) Then
                     File.Move(AddBackslash(SearchFolder, "\") & OldFileName, AddBackslash(SearchFolder, "\") & DateiName)
                 End If
 
@@ -151,7 +152,7 @@ Public Module MdlMain
                 ElseIf InStr(LCase(args(i)), "/limit=") > 0 Then
                     Dim MyValue() As String
                     MyValue = Split(LCase(args(i)), "=")
-                    If UBound(MyValue) = 1 Then
+                    If UBound(MyValue) = 1 AndAlso IsNumeric(MyValue(1)) Then
                         DemoLimit = CInt(MyValue(1))
                     End If
                 End If
@@ -162,8 +163,7 @@ Public Module MdlMain
     Public Function TestInternetConnection() As Boolean
         Try
             Dim myPing = New Ping()
-            myPing.Send("1.1.1.1")
-            TestInternetConnection = True
+            TestInternetConnection = (myPing.Send("1.1.1.1").Status = IPStatus.Success)
 
         Catch ex As Exception
             TestInternetConnection = False
@@ -302,14 +302,13 @@ Public Module MdlMain
             '1. Wir gehen davon aus, dass unser Datumsformat YYYY-MM-DD ist.  
             '2. Die Zeichen "-" muessen in unserem Datum sein !   
             Dim MyStrg() As String = Split(myValue, "-")
-            Dim MyDay As String = MyStrg(0)
+            Dim MyDay As String = MyStrg(2)
             Dim MyMonth As String = MyStrg(1)
-            Dim MyYear As String = MyStrg(2)
+            Dim MyYear As String = MyStrg(0)
 
             FormatiereDatum = Replace(myFormat, "MM", MyMonth)
             FormatiereDatum = Replace(FormatiereDatum, "DD", MyDay)
             FormatiereDatum = Replace(FormatiereDatum, "YYYY", MyYear)
-            FormatiereDatum = myValue
         Catch ex As Exception
             Dim MyFile As String = New StackTrace(True).GetFrame(0).GetFileName
             Dim LineNumber As Integer = New StackTrace(True).GetFrame(0).GetFileLineNumber

@@ -36,12 +36,12 @@ Module mdlafs
         TempArray(PositionDim) = Temp
         PositionDim = PositionDim + 1
 
-        ' Stops as soon as either brace is missing, so a trailing "{" without a "}" stays only in
+        ' Stops as soon as no "}" follows a "{", so a trailing "{" without a "}" stays only in
         ' slot 0.
-        While InStr(Temp, "{") > 0 And InStr(Temp, "}") > 0
+        While InStr(Temp, "{") > 0 AndAlso InStr(InStr(Temp, "{"), Temp, "}") > 0
 
             HelpPosition1 = InStr(Temp, "{")
-            HelpPosition2 = InStr(Temp, "}")
+            HelpPosition2 = InStr(HelpPosition1, Temp, "}")
 
             ReDim Preserve TempArray(PositionDim)
             TempArray(PositionDim) = Mid(Temp, HelpPosition1, HelpPosition2 - HelpPosition1 + 1)

@@ -21,6 +21,7 @@ Public Class EinstellungenTests
             End Try
         End Using
         Assert.Contains("FirstRun=" & Now.ToString("yyyy-MM-dd"), File.ReadAllText(einstellungen))
+        Assert.Equal("05.03.2026", FormatiereDatum("2026-03-05", "dd.MM.yyyy"))
     End Sub
 
     <Fact>
@@ -39,6 +40,11 @@ Public Class EinstellungenTests
         Write_INI("Update", "Version", "1.0", datei)
         Assert.Equal({"; Kommentar", "[Database]", "SERVER=neu", "Port=3306", "", "[Settings]", "ColorMode=1", "[Update]", "Version=1.0"}, File.ReadAllLines(datei))
         File.Delete(datei)
+    End Sub
+
+    <Fact>
+    Public Sub DokumentenNummerNimmtDiePlatzhalterAuchHinterEinerEinzelnenKlammer()
+        Assert.Equal({"R}-{Nr}/{Jahr}", "{Nr}", "{Jahr}"}, CType(SYRINEX_Generate_DokumentenNummer("R}-{Nr}/{Jahr}"), String()))
     End Sub
 
     <Fact>
