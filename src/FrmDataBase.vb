@@ -93,6 +93,8 @@ Public Class FrmDataBase
 			ToolTip1.SetToolTip(IconPictureBox1, "Verbindung OK")
 		Else
 			IconButton5.Visible = False
+			' Changed or failed settings must be tested again before "Weiter" is offered.
+			Button1.Text = "Testen"
 			Label8.Text = "Verbindung nicht OK"
 			ToolTip1.SetToolTip(IconPictureBox1, "Verbindung nicht OK")
 		End If
@@ -290,7 +292,7 @@ Public Class FrmDataBase
 			Try
 				WinAuth = IIf(ComboBox1.SelectedIndex = 0, True, False)
 
-				SyncServerTyp = IIf(ComboBox1.SelectedIndex = 0, 0, 1)
+				SyncServerTyp = IIf(ComboBox4.SelectedIndex = 0, 0, 1)
 				Dim Con As New SqlConnection With {
 						.ConnectionString = SqlCommandConnectionStrg(TextBox1.Text, "", TextBox2.Text, TextBox4.Text, TextBox3.Text, WinAuth)
 						}

@@ -30,6 +30,11 @@ Public Class FrmDataBaseTests
         Assert.Equal("syrinex", Decrypt(Get_InI("Database", "Passwort", "", "")))
 
         Assert.Equal("Weiter", frm.Button1.Text)
+        frm.TextBox3.Text = "falsch"
+        Assert.Equal("Testen", frm.Button1.Text)
+        frm.TextBox3.Text = "syrinex"
+        frm.Button1.PerformClick()
+        Assert.Equal("Weiter", frm.Button1.Text)
         frm.Button1.PerformClick()
         Assert.True(FenneVex.My.MyProject.Forms.FrmDatenbankViewer.Visible)
         Assert.False(frm.Visible)
