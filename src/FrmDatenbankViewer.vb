@@ -76,12 +76,12 @@ Public Class FrmDatenbankViewer
 
                 Case "3" 'Boolean
                     ' The check is case-sensitive for "Yes" or "Ja". Any other text, including an
-                    ' empty box, filters for False, so a selected boolean field always adds a
-                    ' condition.
+                    ' empty box, filters for False (0), so a selected boolean field always adds a
+                    ' condition. bit and tinyint hold 1 and 0 on both server types.
                     If (txt.Text.Contains("Yes") Or txt.Text.Contains("Ja")) Then
-                        Get_MyFilter = "(" & QuoteIdentifier(cmb.Text) & " Like 'True')"
+                        Get_MyFilter = "(" & QuoteIdentifier(cmb.Text) & " = 1)"
                     Else
-                        Get_MyFilter = "(" & QuoteIdentifier(cmb.Text) & " Like 'False')"
+                        Get_MyFilter = "(" & QuoteIdentifier(cmb.Text) & " = 0)"
                     End If
 
                 Case "4", "5"
@@ -204,7 +204,7 @@ Public Class FrmDatenbankViewer
                     If Get_ServerTyp() = 0 Then       'msSQL
                         SqlString = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = ?"
                     Else
-                        SqlString = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE column_name LIKE '%'  AND TABLE_NAME = ?"
+                        SqlString = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE column_name LIKE '%'  AND TABLE_NAME = ? AND TABLE_SCHEMA = DATABASE()"
                     End If
 
                     ' The parameter name is not used for matching, because ODBC binds "?"
@@ -436,7 +436,7 @@ Public Class FrmDatenbankViewer
                                         & "WHERE TABLE_TYPE = 'BASE TABLE' ORDER BY TABLE_NAME"
                     Else
                         SqlString = "SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES " _
-                                        & "WHERE TABLE_TYPE = 'BASE TABLE' ORDER BY TABLE_NAME"
+                                        & "WHERE TABLE_TYPE = 'BASE TABLE' AND TABLE_SCHEMA = DATABASE() ORDER BY TABLE_NAME"
                     End If
 
                     Dim command As OdbcCommand = New OdbcCommand(SqlString, conn)
@@ -474,8 +474,8 @@ Public Class FrmDatenbankViewer
 
     ''' <summary>
     ''' Loading stops re-entrant calls while a query is running. The placeholder table loads
-    ''' nothing. If the SQL is empty or the query fails, the exception is swallowed and the grid
-    ''' keeps its old data.
+    ''' nothing. If the SQL is empty or the query fails, the error is shown and the grid keeps its
+    ''' old data.
     ''' </summary>
     Private Sub FillDataGridView(ByVal TabellenName As String)
         Dim conn As OdbcConnection
@@ -511,10 +511,12 @@ Public Class FrmDatenbankViewer
                         dgvData.DataSource = t
                     End Using
                 Catch ex As Exception
+                    MessageBox.Show("Information: " + ex.Message, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End Try
                 conn.Close()
                 conn.Dispose()
             Catch ex As Exception
+                MessageBox.Show("Information: " + ex.Message, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
         End If
         ' Reset outside the If so that the flag is also cleared when the placeholder is chosen.
@@ -531,7 +533,8 @@ Public Class FrmDatenbankViewer
     End Sub
 
     ''' <summary>
-    ''' Writes dynamic.lst next to the ini file with one report table over the selected table.
+    ''' Writes "&lt;table&gt;.lst", the project that Designen opens and Drucken prints, next to the
+    ''' ini file with one report table over the selected table; an existing project is kept.
     ''' Project lengths use the same units as the column width formula below, 1/1000 mm, so 7500 is
     ''' a 7.5 mm left margin and the content is the paper width minus 15 mm.
     ''' </summary>
@@ -545,7 +548,8 @@ Public Class FrmDatenbankViewer
                 'Open a project file
                 Dim strListPath As String
                 strListPath = ""
-                strListPath = AddBackslash(ExtractFilePath(IniFileName), "\") & "dynamic.lst"
+                strListPath = AddBackslash(ExtractFilePath(IniFileName), "\") & ComboBox1.Text & ".lst"
+                If File_Exist(strListPath) Then Exit Sub
                 myProject.Open(strListPath,
                                LlDomFileMode.Create,
                                LlDomAccessMode.ReadWrite)

@@ -32,8 +32,9 @@ Module mdlDatabase
                 If iServerTyp = 0 Then
                     sqlStrg = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = ?"
                 Else
-                    ' LIKE '%' keeps every column, so only TABLE_NAME filters the rows.
-                    sqlStrg = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE column_name LIKE '%'  AND TABLE_NAME = ?"
+                    ' LIKE '%' keeps every column, so TABLE_NAME and the connected database filter
+                    ' the rows.
+                    sqlStrg = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE column_name LIKE '%'  AND TABLE_NAME = ? AND TABLE_SCHEMA = DATABASE()"
                 End If
 
                 Dim myCommand As New OdbcCommand(sqlStrg, myConn)
@@ -274,9 +275,8 @@ Module mdlDatabase
     End Function
 
     ''' <summary>
-    ''' Returns True once the connection has opened and closed, even if the statement failed,
-    ''' because that error is swallowed. A connection that cannot be opened gives False and writes
-    ''' no log entry.
+    ''' Returns True once the statement has run. A failed statement is logged and gives False; a
+    ''' connection that cannot be opened gives False and writes no log entry.
     ''' </summary>
     Function ExeCuteQuery(SQLStrg As String) As Boolean
 
@@ -293,14 +293,14 @@ Module mdlDatabase
                     Dim myCommand As New OdbcCommand(SQLStrg, myConn)
                     myCommand.ExecuteReader()
                     myCommand.Dispose()
+                    ExeCuteQuery = True
 
                 Catch ex As Exception
+                    WriteErrorLogFile("ExeCuteQuery_ODBC " & SQLStrg, New System.Diagnostics.StackTrace(True).GetFrame(0).GetFileName(), New System.Diagnostics.StackTrace(True).GetFrame(0).GetFileLineNumber(), ex.Message)
                 End Try
 
                 myConn.Close()
                 myConn.Dispose()
-
-                ExeCuteQuery = True
 
             Catch ex As Exception
             End Try

@@ -32,8 +32,19 @@ INSERT INTO artikel (Artikel, Bezeichnung, Preis, Aktiv, Angelegt) VALUES
   (1004, 'Hammer',         12.95, 1, '2023-04-20'),
   (1005, 'Zange',           9.49, 0, '2023-05-05');
 
--- The program's login; it may see only this database.
+-- A second database on the same server with a table of the same name; the program keeps to
+-- the database its settings name.
+CREATE DATABASE IF NOT EXISTS SYRINEX_ARCHIV_DB CHARACTER SET utf8mb4;
+DROP TABLE IF EXISTS SYRINEX_ARCHIV_DB.artikel;
+CREATE TABLE SYRINEX_ARCHIV_DB.artikel (
+  Artikel INT NOT NULL PRIMARY KEY,
+  Lager   VARCHAR(20)
+);
+
+-- The program's login; it may change this database and read the second one.
 CREATE OR REPLACE USER 'syrinex'@'localhost' IDENTIFIED BY 'syrinex';
 CREATE OR REPLACE USER 'syrinex'@'127.0.0.1' IDENTIFIED BY 'syrinex';
 GRANT ALL ON SYRINEX_WAWI_DB.* TO 'syrinex'@'localhost';
 GRANT ALL ON SYRINEX_WAWI_DB.* TO 'syrinex'@'127.0.0.1';
+GRANT SELECT ON SYRINEX_ARCHIV_DB.* TO 'syrinex'@'localhost';
+GRANT SELECT ON SYRINEX_ARCHIV_DB.* TO 'syrinex'@'127.0.0.1';

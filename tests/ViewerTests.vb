@@ -33,7 +33,8 @@ Public Class ViewerTests
     <Fact>
     Public Sub AnzeigenFiltertSortiertUndMerktSichDieAuswahl()
         Dim frm As FrmDatenbankViewer = ArtikelAnzeigen()
-        Assert.Contains("mandant", Einträge(frm.ComboBox1))
+        ' The archive database beside it (stubs/syrinex.sql) adds neither tables nor columns.
+        Assert.Equal({"Bitte wählen", "artikel", "mandant"}, Einträge(frm.ComboBox1))
         Assert.Equal({"Bitte wählen", "Artikel", "Bezeichnung", "Preis", "Aktiv", "Angelegt"}, Einträge(frm.CmbField1))
         Assert.IsType(Of MyListItem)(frm.CmbField1.Items(1))
         Assert.Equal({"Schlauch 10 m", "Schraubendreher", "Schraube M6"}, Zeilen(frm).Select(Function(r) r.Cells("Bezeichnung").Value.ToString))
@@ -44,6 +45,12 @@ Public Class ViewerTests
         Assert.Equal("Bezeichnung", wieder.CmbField1.Text)
         Assert.Equal("Absteigend", wieder.CmbSort2.Text)
         Assert.Equal("Sch*", wieder.TxtFilter1.Text)
+
+        wieder.TxtFilter1.Text = ""
+        wieder.CmbField3.SelectedIndex = Einträge(wieder.CmbField3).IndexOf("Aktiv")
+        wieder.TxtFilter3.Text = "Nein"
+        wieder.Button3.PerformClick()
+        Assert.Equal({"Zange"}, Zeilen(wieder).Select(Function(r) r.Cells("Bezeichnung").Value.ToString))
         wieder.Dispose()
     End Sub
 
@@ -90,6 +97,9 @@ Public Class ViewerTests
         Dim inhalt As String = File.ReadAllText(projekt)
         Assert.Contains("Table=artikel", inhalt)
         Assert.Contains("Column=""Bezeichnung""|artikel.Bezeichnung|", inhalt)
+        ' The generated project takes the widths of the grid's columns.
+        Dim breite = Function(spalte As String) CDbl(inhalt.Split({vbCrLf, vbLf}, StringSplitOptions.None).First(Function(z) z.StartsWith("Column=""" & spalte & """")).Split("|"c)(2))
+        Assert.True(breite("Bezeichnung") > breite("Aktiv"))
         frm.Dispose()
     End Sub
 
@@ -109,7 +119,21 @@ Public Class ViewerTests
         Assert.StartsWith("Artikel" & vbTab & "Bezeichnung" & vbTab & "Preis", zeilen(0))
         Assert.StartsWith("1003" & vbTab & "Schlauch 10 m", zeilen(1))
         Assert.StartsWith("1001" & vbTab & "Schraube M6", zeilen(3))
+
+        ' A designed project is printed as it is.
+        File.WriteAllLines(projekt, {"Table=artikel", "Column=""Bezeichnung""|artikel.Bezeichnung|50000"})
+        frm.Button1.PerformClick()
+        Assert.Equal("Bezeichnung", File.ReadAllLines(vorschau)(0))
         frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub DatenbankHilfenMeldenFehlerUndBleibenInDerEingestelltenDatenbank()
+        Programm.Starte()
+        Programm.MariaDB()
+        Assert.False(ExeCuteQuery("UPDATE `fehlt` SET `Preis` = 1"))
+        Assert.True(ExeCuteQuery("UPDATE `artikel` SET `Preis` = `Preis` WHERE `Artikel` = 0"))
+        Assert.Equal("`Artikel`, `Bezeichnung`, `Preis`, `Aktiv`, DATE_FORMAT(`Angelegt`,'%d-%m-%Y') as Angelegt", mdlDatabase.Get_All_Fields("artikel"))
     End Sub
 
     <Fact>
