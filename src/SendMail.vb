@@ -23,7 +23,7 @@ Public Module SendMail
         Dim myarray As Array
         myarray = Split(TO_Email_Address, ";")
         If myarray.Length > 1 Then
-            TO_Email_Address = (myarray(0))
+            TO_Email_Address = Trim(myarray(0))
         End If
 
         Dim i As Integer
@@ -38,7 +38,7 @@ Public Module SendMail
             If myarray.Length > 1 Then
 
                 For i = 1 To myarray.Length - 1
-                    SMTP_Message.To.Add(myarray(i))
+                    If Trim(myarray(i)) <> "" Then SMTP_Message.To.Add(Trim(myarray(i)))
                 Next
             End If
 
@@ -50,14 +50,13 @@ Public Module SendMail
             'we configure the SMTP server
             Dim SMTP_Server As New SmtpClient("smtp.vendor.example")
             SMTP_Server.UseDefaultCredentials = False
-            SMTP_Server.EnableSsl = False
+            SMTP_Server.EnableSsl = True
             SMTP_Server.Port = 587
             SMTP_Server.Credentials = New NetworkCredential("software@vendor.example", "<SMTP_PASSWORD>")
 
             Try
                 'we try to send the message
                 SMTP_Server.Send(SMTP_Message)
-                SMTP_Server.Dispose()
                 Send_Email = True
             Catch ex As Exception
 
@@ -69,6 +68,9 @@ Public Module SendMail
                 End If
 
                 MsgBox(a)
+            Finally
+                SMTP_Server.Dispose()
+                SMTP_Message.Dispose()
             End Try
 
         Catch ex As Exception
