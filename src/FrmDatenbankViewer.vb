@@ -49,12 +49,12 @@ Public Class FrmDatenbankViewer
     ''' and 5 add no condition. Any exception, such as no selected item, yields "".
     ''' </summary>
     Private Function Get_MyFilter(ByVal cmb As ComboBox, ByVal txt As TextBox) As String
-        Dim SF As MyListItem = cmb.SelectedItem
+        Dim SelectedField As MyListItem = cmb.SelectedItem
 
         Get_MyFilter = ""
 
         Try
-            Select Case SF.ItemData.ToString()
+            Select Case SelectedField.ItemData.ToString()
                 Case "0" 'leer
                 Case "1" 'Number
                     If IsNumeric(txt.Text) Then
@@ -92,8 +92,9 @@ Public Class FrmDatenbankViewer
     End Function
 
     ''' <summary>
-    ''' The sort combo index follows the item order added in Form1_Load: 0 no sort, 1 ascending, 2
-    ''' descending. The column sorted is the one chosen in the field combo of the same position.
+    ''' The sort combo index follows the item order added in FrmDatenbankViewer_Load: 0 no sort, 1
+    ''' ascending, 2 descending. The column sorted is the one chosen in the field combo of the same
+    ''' position.
     ''' </summary>
     Private Function Get_MySort(ByVal cmb As ComboBox, ByVal cmbFields As ComboBox) As String
         Get_MySort = ""
@@ -133,7 +134,7 @@ Public Class FrmDatenbankViewer
 
         Try
 
-            If CDbl(CStr(Get_ServerTyp())) = 0 Then       'msSQL
+            If Get_ServerTyp() = 0 Then       'msSQL
                 ' "Alle" is not numeric, so choosing it leaves out TOP and returns every row.
                 If IsNumeric(ComboBox2.Text) Then
                     SqlString = "Select Top " & ComboBox2.Text & " * from [" & Replace(ComboBox1.Text, "]", "]]") & "]"
@@ -166,7 +167,7 @@ Public Class FrmDatenbankViewer
                 End If
 
                 ' MySQL limits the rows at the end of the statement; "Alle" sets no limit.
-                If CDbl(CStr(Get_ServerTyp())) <> 0 And IsNumeric(ComboBox2.Text) Then
+                If Get_ServerTyp() <> 0 And IsNumeric(ComboBox2.Text) Then
                     SqlString = SqlString & " LIMIT " & ComboBox2.Text
                 End If
 
@@ -323,10 +324,10 @@ Public Class FrmDatenbankViewer
     End Sub
 
     ''' <summary>
-    ''' The sort combos and ComboBox2 are filled before InitDataSet. Its table selection triggers
+    ''' The sort combos and ComboBox2 are filled before FillTableList. Its table selection triggers
     ''' Get_All_Fields, which calls Load_Settings on the sort combos and needs their items in place.
     ''' </summary>
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub FrmDatenbankViewer_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Text = PKtName & "-Datenbank Viewer"
         SetMyFormColors(Me, "")
 
@@ -395,7 +396,7 @@ Public Class FrmDatenbankViewer
         ' every row.
         ComboBox2.SelectedIndex = 1
 
-        InitDataSet()
+        FillTableList()
 
         FrmSplashScreen.Close()
         FrmSplashScreen.Dispose()
@@ -411,7 +412,7 @@ Public Class FrmDatenbankViewer
     ''' which loads its fields. Names are stored in lower case, so the saved LastTabelle matches
     ''' only in that form. Query errors are logged and leave only the placeholder.
     ''' </summary>
-    Private Sub InitDataSet()
+    Private Sub FillTableList()
         Dim conn As OdbcConnection
         Dim ConnStrg As String
         Dim SqlString As String = ""
@@ -448,7 +449,7 @@ Public Class FrmDatenbankViewer
                     reader.Close()
 
                 Catch ex As Exception
-                    WriteErrorLogFile("InitDataSet", New StackTrace(True).GetFrame(0).GetFileName, CStr(New StackTrace(True).GetFrame(0).GetFileLineNumber()), ex.Message)
+                    WriteErrorLogFile("FillTableList", New StackTrace(True).GetFrame(0).GetFileName, CStr(New StackTrace(True).GetFrame(0).GetFileLineNumber()), ex.Message)
                 End Try
                 conn.Close()
                 conn.Dispose()
@@ -524,7 +525,7 @@ Public Class FrmDatenbankViewer
     End Sub
 
     ''' <summary>
-    ''' Also raised by the SelectedIndex assignments in InitDataSet, so the fields load at startup.
+    ''' Also raised by the SelectedIndex assignments in FillTableList, so the fields load at startup.
     ''' </summary>
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
         If ComboBox1.Text <> "" Then
@@ -546,9 +547,7 @@ Public Class FrmDatenbankViewer
             Using myProject As New ProjectList(LL)
 
                 'Open a project file
-                Dim strListPath As String
-                strListPath = ""
-                strListPath = AddBackslash(ExtractFilePath(IniFileName), "\") & ComboBox1.Text & ".lst"
+                Dim strListPath As String = AddBackslash(ExtractFilePath(IniFileName), "\") & ComboBox1.Text & ".lst"
                 If File_Exist(strListPath) Then Exit Sub
                 myProject.Open(strListPath,
                                LlDomFileMode.Create,
@@ -569,16 +568,15 @@ Public Class FrmDatenbankViewer
                 Dim rc As New ObjectReportContainer(myProject.Objects)
                 rc.Position.Set(7500, 5000, maxContentSize, paperSize.Height - 10000)
                 'add a sub-item pointing to the selected table
-                Dim [sub] As New SubItemTable(rc.SubItems)
-                [sub].TableId = ComboBox1.Text
-                Dim subTable As SubItemTable = [sub]
+                Dim subTable As New SubItemTable(rc.SubItems)
+                subTable.TableId = ComboBox1.Text
                 'add some column headers and corresponding table fields
                 Dim tableLineHeader As New TableLineHeader(subTable.Lines.Header)
                 Dim tableLineData As New TableLineData(subTable.Lines.Data)
-                Dim bonusPixel As Integer = 0
+                Dim dpiX As Integer = 0
                 Using g As Graphics = Me.CreateGraphics
                     ' DPI is used to convert grid pixel widths into project units.
-                    bonusPixel = g.DpiX
+                    dpiX = g.DpiX
                 End Using
 
                 Dim ShowOnlyDisplayableColumns As Boolean = False
@@ -594,11 +592,11 @@ Public Class FrmDatenbankViewer
                 ' by maxContentSize / allColumnWidth, so together they fill the content width.
                 ' Example: 195000 available against 390000 summed gives a factor of 0.5. Pixel
                 ' width 96 at 96 dpi converts to 25400 units.
-                For xx = 1 To 2
+                For pass = 1 To 2
                     For Each dataGridViewColumn As DataGridViewColumn In dgvData.Columns
                         If dataGridViewColumn.Visible Then
                             'Breite eines Wertes in der Datenbank
-                            width = dataGridViewColumn.Width * 2.54 / bonusPixel * 10000
+                            width = dataGridViewColumn.Width * 2.54 / dpiX * 10000
                             'Breite aller sichtbaren Spalten im Grid
                             currentWidth = currentWidth + width
                             ' With the check box set, both passes stop before the column that
@@ -608,7 +606,7 @@ Public Class FrmDatenbankViewer
                                     Exit For
                                 End If
                             End If
-                            If xx = 1 Then
+                            If pass = 1 Then
                                 allColumnWidth = allColumnWidth + width
                             Else
                                 AddHeaderAndData(tableLineHeader, tableLineData, dataGridViewColumn, (width * currentFactor).ToString)
@@ -671,11 +669,11 @@ Public Class FrmDatenbankViewer
         Dim i As Integer = 0
         ' This is the total number of grid columns, visible and hidden, so the loop below visits
         ' every cell by its column index.
-        Dim intRowCount = dt.Columns.Count + intNotSichtbareCount
+        Dim intColumnCount = dt.Columns.Count + intNotSichtbareCount
         For Each dataGridViewRow As DataGridViewRow In dgvData.Rows
             dt.Rows.Add()
             Dim nDatarow As DataRow = dt.Rows(i)
-            For x = 0 To intRowCount - 1
+            For x = 0 To intColumnCount - 1
                 If dataGridViewRow.Cells(x).Visible Then
                     If dataGridViewRow.Cells(x).ValueType.ToString = "System.Drawing.Image" Then
                         ' Image values are copied only when they are not Nothing and their text
@@ -699,8 +697,7 @@ Public Class FrmDatenbankViewer
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Try
-            Dim strMyFile As String = ""
-            strMyFile = AddBackslash(ExtractFilePath(IniFileName), "\") & ComboBox1.Text & ".lst"
+            Dim strMyFile As String = AddBackslash(ExtractFilePath(IniFileName), "\") & ComboBox1.Text & ".lst"
             Dim provider As New combit.ListLabel24.DataProviders.AdoDataProvider(GetDataTable())
             LL.DataSource = provider
             LL.AutoShowPrintOptions = True
@@ -711,14 +708,13 @@ Public Class FrmDatenbankViewer
         End Try
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles tbDescription.TextChanged
+    Private Sub tbDescription_TextChanged(sender As Object, e As EventArgs) Handles tbDescription.TextChanged
 
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Try
-            Dim strMyFile As String = ""
-            strMyFile = AddBackslash(ExtractFilePath(IniFileName), "\") & ComboBox1.Text & ".lst"
+            Dim strMyFile As String = AddBackslash(ExtractFilePath(IniFileName), "\") & ComboBox1.Text & ".lst"
 
             ' Printing needs "<table>.lst" to exist. Without it the click does nothing.
             If File_Exist(strMyFile) Then
@@ -817,8 +813,8 @@ Public Class FrmDatenbankViewer
         ColorModus = 0
         HellToolStripMenuItem.Checked = IIf(ColorModus = 0, True, False)
         DunkelToolStripMenuItem.Checked = IIf(ColorModus = 1, True, False)
-        ' The theme is stored in the shared "Settings" section, and Form1_Load reads it from
-        ' there.
+        ' The theme is stored in the shared "Settings" section, and FrmDatenbankViewer_Load reads it
+        ' from there.
         Write_INI("Settings", "ColorMode", CStr(ColorModus), "")
 
         SetMyFormColors(Me, "")
