@@ -45,9 +45,9 @@ Public Class FrmDataBase
 	''' Matches only when both column 0 (Mandant) and column 1 (path) are equal. A row with fewer
 	''' than two subitems throws, which is caught and reported as False.
 	''' </summary>
-	Private Function FindSearchPathListview(ByVal Listbox As ListView, ByVal NewPath As String, ByVal Mandant As String) As Boolean
+	Private Function FindSearchPathListview(ByVal lvw As ListView, ByVal NewPath As String, ByVal Mandant As String) As Boolean
 		Try
-			For Each X In Listbox.Items
+			For Each X In lvw.Items
 				If NewPath = X.Subitems(1).Text And Mandant = X.Subitems(0).Text Then
 					Return True
 				End If
@@ -114,15 +114,15 @@ Public Class FrmDataBase
 	End Sub
 
 	'*************************************************
-	Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Button1.Click
+	Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 		Dim ServerTyp As Integer
-		Dim WinAuth As Boolean
+		Dim DirektAnmeldung As Boolean
 
 		' Index 0 of ComboBox4 maps to type 0 (SQL Server). Every other entry maps to type 1.
 		ServerTyp = IIf(ComboBox4.SelectedIndex = 0, 0, 1)
-		WinAuth = IIf(ComboBox1.SelectedIndex = 0, True, False)
+		DirektAnmeldung = IIf(ComboBox1.SelectedIndex = 0, True, False)
 
-		Dim ConStrg As String = Get_NewConnectionStrg(TextBox1.Text, ServerTyp, ComboBox3.Text, TextBox2.Text, TextBox4.Text, TextBox3.Text, WinAuth)
+		Dim ConStrg As String = Get_NewConnectionStrg(TextBox1.Text, ServerTyp, ComboBox3.Text, TextBox2.Text, TextBox4.Text, TextBox3.Text, DirektAnmeldung)
 
 		'Somit wird der Weitermach Button angezeigt
 		If Button1.Text = "Weiter" Then
@@ -147,7 +147,7 @@ Public Class FrmDataBase
 			' "Windowsanmeldung" is "0" for ComboBox1 index 0, "1" for index 1, and always "0" for
 			' type 1 servers.
 			If ServerTyp = 0 Then
-				If WinAuth = True Then
+				If DirektAnmeldung = True Then
 					Write_INI("Database", "Windowsanmeldung", "0", "")
 				Else
 					Write_INI("Database", "Windowsanmeldung", "1", "")
@@ -272,12 +272,12 @@ Public Class FrmDataBase
 	Private Sub IconButton1_Click(sender As Object, e As EventArgs) Handles IconButton1.Click
 		FrmSelectDB.StartTheForm(Me)
 		If FrmSelectDB.Abbrechen = False Then
-			Dim TMPStrg As String = FrmSelectDB.DataBaseStrg
+			Dim ServerName As String = FrmSelectDB.DataBaseStrg
 			FrmSelectDB.Close()
 
 			' Assigning only on change avoids a needless TextChanged and connection status reset.
-			If TextBox1.Text <> TMPStrg Then
-				TextBox1.Text = TMPStrg
+			If TextBox1.Text <> ServerName Then
+				TextBox1.Text = ServerName
 				TextBox1.Select()
 			End If
 		End If
@@ -287,14 +287,14 @@ Public Class FrmDataBase
 		' The Using block restores the cursor on every exit path, including the silent exit after
 		' an exception.
 		Using MyHourGlass As New CHourGlass(Me)
-			Dim WinAuth As Boolean
+			Dim DirektAnmeldung As Boolean
 
 			Try
-				WinAuth = IIf(ComboBox1.SelectedIndex = 0, True, False)
+				DirektAnmeldung = IIf(ComboBox1.SelectedIndex = 0, True, False)
 
 				SyncServerTyp = IIf(ComboBox4.SelectedIndex = 0, 0, 1)
 				Dim Con As New SqlConnection With {
-						.ConnectionString = SqlCommandConnectionStrg(TextBox1.Text, "", TextBox2.Text, TextBox4.Text, TextBox3.Text, WinAuth)
+						.ConnectionString = SqlCommandConnectionStrg(TextBox1.Text, "", TextBox2.Text, TextBox4.Text, TextBox3.Text, DirektAnmeldung)
 						}
 
 				Con.Open()
@@ -310,7 +310,7 @@ Public Class FrmDataBase
 
 						' The connection string is always built for type 0, while the current
 						' ComboBox4 index is passed as the type to check.
-						If IsSYRINEXDataBase(Get_NewConnectionStrg(TextBox1.Text, 0, DR.Item("Database_Name"), TextBox2.Text, TextBox4.Text, TextBox3.Text, WinAuth), ComboBox4.SelectedIndex, False) = True Then
+						If IsSYRINEXDataBase(Get_NewConnectionStrg(TextBox1.Text, 0, DR.Item("Database_Name"), TextBox2.Text, TextBox4.Text, TextBox3.Text, DirektAnmeldung), ComboBox4.SelectedIndex, False) = True Then
 							' Skips names already present, so repeated searches don't add
 							' duplicates.
 							If FindSearchComboBox(ComboBox3, DR.Item("Database_Name")) = False Then
