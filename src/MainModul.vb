@@ -19,7 +19,6 @@ Public Module MainModul
 		Dim val As String
 		Dim firstvalue As Date = Date.Now
 		Dim myArray() As String
-		Dim Limittext As String
 
 		Dim NeedShowForm As Boolean = False
 
@@ -45,8 +44,7 @@ Public Module MainModul
                 ElseIf InStr(LCase(commandLineArgs(u)), "/limit=") > 0 Then
                     myArray = Split(LCase(commandLineArgs(u)), "=")
                     If UBound(myArray) = 1 AndAlso IsNumeric(myArray(1)) Then
-                        Limittext = (myArray(1))
-                        DemoLimit = CInt(Limittext)
+                        DemoLimit = CInt(myArray(1))
                     End If
                 End If
             Next

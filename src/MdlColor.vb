@@ -40,7 +40,7 @@ Public Module MdlColor
     ''' </summary>
     Public Sub SetMyFormColors(Frm As Form, Optional MyExcludeControls As String = "")
 
-        ' ColorModus 0 means light, and every other value means dark here. SetControlColors1
+        ' ColorModus 0 means light, and every other value means dark here. SetControlColors
         ' instead acts only on 0 and 1.
         If ColorModus = 0 Then
             Frm.BackColor = LightFormColor
@@ -185,7 +185,7 @@ Public Module MdlColor
     ''' instead of reading ColorModus. A value other than 0 or 1 leaves the control unchanged. Only
     ''' Label, GroupBox, CheckBox and IconButton are handled.
     ''' </summary>
-    Public Sub SetControlColors1(cControl As Control, myColorMode As Integer)
+    Public Sub SetControlColors(cControl As Control, myColorMode As Integer)
         'myColorMode 0 = Light
         'myColorMode 1 = Dark
 

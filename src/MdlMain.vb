@@ -46,8 +46,7 @@ Public Module MdlMain
     Public Function Get_ServerTyp() As Integer
         ' The stored text is converted to Integer on return; a missing key gives the default "0",
         ' so 0.
-        Dim MySearch As String = Get_InI("Database", "ServerTyp", "0", "")
-        Get_ServerTyp = MySearch
+        Get_ServerTyp = Get_InI("Database", "ServerTyp", "0", "")
     End Function
 
 #Region "Suchfunktionen"
@@ -228,8 +227,7 @@ Public Module MdlMain
     End Function
 
     Public Function FormatiereZeit(myFormat As String) As String
-        Dim DatumStrg As String = DateTime.Now.ToString(myFormat)
-        FormatiereZeit = DatumStrg
+        FormatiereZeit = DateTime.Now.ToString(myFormat)
     End Function
 
     ''' <summary>
@@ -429,10 +427,8 @@ Public Module MdlMain
         Return sText.Substring(sText.Length - nLen)
     End Function
 
-    Public Function Get_FileExstension(PfadZurDatei As String) As String
-        Dim tmpInfo As IO.FileInfo
-        tmpInfo = New IO.FileInfo(PfadZurDatei)
-        Get_FileExstension = tmpInfo.Extension
+    Public Function Get_FileExtension(PfadZurDatei As String) As String
+        Get_FileExtension = New IO.FileInfo(PfadZurDatei).Extension
     End Function
 
     Public Function AddBackslash(Path As String, Optional ch As String = "\") As String
@@ -544,8 +540,7 @@ Public Module MdlMain
     Public Function Get_SYRINEX_InI(lpAppName As String, lpKeyName As String, LPDefault As String) As String
         Dim INI As INIDatei = New INIDatei
         INI.Pfad = IniFileSYRINEX
-        Dim MySearch As String = INI.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
-        Get_SYRINEX_InI = MySearch
+        Get_SYRINEX_InI = INI.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
     End Function
 
     Public Function Get_InI(lpAppName As String, lpKeyName As String, Optional LPDefault As String = "", Optional NewIniPath As String = "") As String
@@ -555,8 +550,7 @@ Public Module MdlMain
         Else
             INI.Pfad = IniFileName
         End If
-        Dim MySearch As String = INI.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
-        Get_InI = MySearch
+        Get_InI = INI.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
     End Function
 
     Public Sub Write_INI(Abschnitt As String, Eintrag As String, Wert As String, Optional NewIniPath As String = "")
@@ -655,8 +649,7 @@ Public Module MdlMain
         ' Settings live in PKtName & ".atd" inside the given folder, the same path
         ' WriteFolderSettings uses.
         INI.Pfad = AddBackslash(FolderPath, "\") & PKtName & ".atd"
-        Dim MySearch As String = INI.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
-        GetFolderSettings = MySearch
+        GetFolderSettings = INI.WertLesen(lpAppName, lpKeyName, LPDefault, 1024)
     End Function
 
     Public Sub WriteFolderSettings(Abschnitt As String, Eintrag As String, Wert As String, FolderPath As String)

@@ -15,7 +15,7 @@ Public Module SendMail
                                   ByVal FROM_Email_Address As String,
                                   ByVal Subject_Title As String,
                                   ByVal Text_Body As String,
-                                  Optional ByVal Attachements_Path As String = "") As Boolean
+                                  Optional ByVal Attachments_Path As String = "") As Boolean
 
         Send_Email = False
         If TO_Email_Address Like "" Then MsgBox("Email Adress TO is empty", MsgBoxStyle.Critical, "Send_Email") : Exit Function
@@ -60,14 +60,14 @@ Public Module SendMail
                 Send_Email = True
             Catch ex As Exception
 
-                Dim a As String
+                Dim Fehlertext As String
                 If ex.InnerException Is Nothing Then
-                    a = ex.Message
+                    Fehlertext = ex.Message
                 Else
-                    a = ex.Message & vbNewLine & ex.InnerException.Message
+                    Fehlertext = ex.Message & vbNewLine & ex.InnerException.Message
                 End If
 
-                MsgBox(a)
+                MsgBox(Fehlertext)
             Finally
                 SMTP_Server.Dispose()
                 SMTP_Message.Dispose()
@@ -75,15 +75,15 @@ Public Module SendMail
 
         Catch ex As Exception
 
-            Dim a As String
+            Dim Fehlertext As String
             If ex.InnerException Is Nothing Then
-                a = ex.Message
+                Fehlertext = ex.Message
             Else
-                a = ex.Message & vbNewLine & ex.InnerException.Message
+                Fehlertext = ex.Message & vbNewLine & ex.InnerException.Message
             End If
 
 
-            MsgBox(a)
+            MsgBox(Fehlertext)
         End Try
 
     End Function

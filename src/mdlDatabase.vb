@@ -278,11 +278,11 @@ Module mdlDatabase
     ''' Returns True once the statement has run. A failed statement is logged and gives False; a
     ''' connection that cannot be opened gives False and writes no log entry.
     ''' </summary>
-    Function ExeCuteQuery(SQLStrg As String) As Boolean
+    Function ExecuteQuery(SQLStrg As String) As Boolean
 
         Dim MyConnectionStrg As String
 
-        ExeCuteQuery = False
+        ExecuteQuery = False
 
         Try
             MyConnectionStrg = Get_MyConnectionStrg()
@@ -293,10 +293,10 @@ Module mdlDatabase
                     Dim myCommand As New OdbcCommand(SQLStrg, myConn)
                     myCommand.ExecuteReader()
                     myCommand.Dispose()
-                    ExeCuteQuery = True
+                    ExecuteQuery = True
 
                 Catch ex As Exception
-                    WriteErrorLogFile("ExeCuteQuery_ODBC " & SQLStrg, New System.Diagnostics.StackTrace(True).GetFrame(0).GetFileName(), New System.Diagnostics.StackTrace(True).GetFrame(0).GetFileLineNumber(), ex.Message)
+                    WriteErrorLogFile("ExecuteQuery_ODBC " & SQLStrg, New System.Diagnostics.StackTrace(True).GetFrame(0).GetFileName(), New System.Diagnostics.StackTrace(True).GetFrame(0).GetFileLineNumber(), ex.Message)
                 End Try
 
                 myConn.Close()
@@ -313,7 +313,7 @@ Module mdlDatabase
             errFileName = New System.Diagnostics.StackTrace(True).GetFrame(0).GetFileName()
             errLineNumber = New System.Diagnostics.StackTrace(True).GetFrame(0).GetFileLineNumber()
 
-            WriteErrorLogFile("ExeCuteQuery_ODBC " & SQLStrg, errFileName, errLineNumber, ex.Message)
+            WriteErrorLogFile("ExecuteQuery_ODBC " & SQLStrg, errFileName, errLineNumber, ex.Message)
 
         End Try
     End Function

@@ -27,7 +27,7 @@ Module mdlafs
         'n = Platzhalter
         Dim Temp As String
         Dim TempArray() As String = Nothing
-        Dim PositionDim, HelpPosition1, HelpPosition2 As Integer
+        Dim PositionDim, StartPosition, EndPosition As Integer
 
         Temp = myText
 
@@ -40,16 +40,16 @@ Module mdlafs
         ' slot 0.
         While InStr(Temp, "{") > 0 AndAlso InStr(InStr(Temp, "{"), Temp, "}") > 0
 
-            HelpPosition1 = InStr(Temp, "{")
-            HelpPosition2 = InStr(HelpPosition1, Temp, "}")
+            StartPosition = InStr(Temp, "{")
+            EndPosition = InStr(StartPosition, Temp, "}")
 
             ReDim Preserve TempArray(PositionDim)
-            TempArray(PositionDim) = Mid(Temp, HelpPosition1, HelpPosition2 - HelpPosition1 + 1)
+            TempArray(PositionDim) = Mid(Temp, StartPosition, EndPosition - StartPosition + 1)
             PositionDim = PositionDim + 1
 
             ' Keeps only the text after the first "}", so the next pass finds the following
             ' placeholder.
-            Temp = Right(Temp, Len(Temp) - HelpPosition2)
+            Temp = Right(Temp, Len(Temp) - EndPosition)
         End While
 
         Return TempArray
@@ -173,42 +173,42 @@ Module mdlafs
         Dim myVal As Boolean
 
         Dim sDir As String
-        Dim mySMTPPW As String
-        Dim ZielFehler As String = ""
+        Dim sWert As String
+        Dim Fehler As String = ""
 
         sDir = Get_InI("MandantSettings" & MyValue, "Source")
 
         If Not My.Computer.FileSystem.DirectoryExists(sDir) Then
-            ZielFehler = ZielFehler & vbNewLine & "Quell Verzeichnis wurde nicht gefunden"
+            Fehler = Fehler & vbNewLine & "Quell Verzeichnis wurde nicht gefunden"
         End If
 
         sDir = Get_InI("MandantSettings" & MyValue, "Target")
 
         If Not My.Computer.FileSystem.DirectoryExists(sDir) Then
-            ZielFehler = ZielFehler & vbNewLine & "Ziel Verzeichnis wurde nicht gefunden"
+            Fehler = Fehler & vbNewLine & "Ziel Verzeichnis wurde nicht gefunden"
         End If
 
-        mySMTPPW = Get_InI("MandantSettings" & MyValue, "Beraternummer")
-        If Not IsNumeric(mySMTPPW) Then
-            ZielFehler = ZielFehler & vbNewLine & "Beraternummer ist fehlerhaft"
+        sWert = Get_InI("MandantSettings" & MyValue, "Beraternummer")
+        If Not IsNumeric(sWert) Then
+            Fehler = Fehler & vbNewLine & "Beraternummer ist fehlerhaft"
         End If
 
-        mySMTPPW = Get_InI("MandantSettings" & MyValue, "Client")
-        If Not IsNumeric(mySMTPPW) Then
-            ZielFehler = ZielFehler & vbNewLine & "Client ist fehlerhaft"
+        sWert = Get_InI("MandantSettings" & MyValue, "Client")
+        If Not IsNumeric(sWert) Then
+            Fehler = Fehler & vbNewLine & "Client ist fehlerhaft"
         End If
 
-        mySMTPPW = Get_InI("MandantSettings" & MyValue, "Clientname")
-        If mySMTPPW = "" Then
-            ZielFehler = ZielFehler & vbNewLine & "Clientname ist fehlerhaft"
+        sWert = Get_InI("MandantSettings" & MyValue, "Clientname")
+        If sWert = "" Then
+            Fehler = Fehler & vbNewLine & "Clientname ist fehlerhaft"
         End If
 
 
         ' All failures are collected into one message before deciding, so the user sees every
         ' problem at once; the message box is skipped when BeQuiet is set.
-        If ZielFehler <> "" Then
+        If Fehler <> "" Then
 
-            Dim myFehlerText As String = "folgende Fehler müssen korrigiert werden:" & ZielFehler
+            Dim myFehlerText As String = "folgende Fehler müssen korrigiert werden:" & Fehler
             If BeQuiet = False Then
                 MsgBox(myFehlerText, MsgBoxStyle.Critical, PKtName)
             End If
@@ -704,7 +704,7 @@ Module mdlafs
     ''' is not numeric, and articles with any other tax class or none, add nothing. All slots stay 0
     ''' for a non-numeric ID, an order without lines or a failed connection.
     ''' </summary>
-    Public Function SYRINEX_Get_Postionen_from_Auftrag(ByVal AuftragsID As String) As System.Array
+    Public Function SYRINEX_Get_Positionen_from_Auftrag(ByVal AuftragsID As String) As System.Array
         'Wichtig nach welchen Basis
 
         Dim SYRINEX_GesamtBetrag(2) As Double
@@ -781,14 +781,6 @@ Module mdlafs
                                                 SYRINEX_GesamtBetrag(2) = SYRINEX_GesamtBetrag(2) + myODBCReader("Anzahl") * myODBCReader("Preis")
                                         End Select
                                 End Select
-
-                                Dim myPositionsBetrag As Double = myODBCReader("Anzahl") * myODBCReader("Preis")
-
-                                SYRINEX_GesamtBetrag(0) = SYRINEX_GesamtBetrag(0)
-                                SYRINEX_GesamtBetrag(1) = SYRINEX_GesamtBetrag(1)
-                                SYRINEX_GesamtBetrag(2) = SYRINEX_GesamtBetrag(2)
-
-                                SYRINEX_GesamtBetrag(0) = SYRINEX_GesamtBetrag(0)
                             End If
                         End If
                     Loop
@@ -799,14 +791,14 @@ Module mdlafs
                 Catch ex As Exception
                     Dim strFile As String = (New Diagnostics.StackTrace(True)).GetFrame(0).GetFileName
                     Dim strLine As String = (New Diagnostics.StackTrace(True)).GetFrame(0).GetFileLineNumber
-                    WriteErrorLogFile("SYRINEX_Get_Postionen_from_Auftrag", strFile, strLine, ex.Message)
+                    WriteErrorLogFile("SYRINEX_Get_Positionen_from_Auftrag", strFile, strLine, ex.Message)
                 End Try
                 myODBCConn.Close()
                 myODBCConn.Dispose()
             Catch ex As Exception
                 Dim strFile As String = (New Diagnostics.StackTrace(True)).GetFrame(0).GetFileName
                 Dim strLine As String = (New Diagnostics.StackTrace(True)).GetFrame(0).GetFileLineNumber
-                WriteErrorLogFile("SYRINEX_Get_Postionen_from_Auftrag", strFile, strLine, ex.Message)
+                WriteErrorLogFile("SYRINEX_Get_Positionen_from_Auftrag", strFile, strLine, ex.Message)
             End Try
         End If
 
@@ -831,9 +823,9 @@ Module mdlafs
 
             Dim myArray() As String = Split(myValue, "-")
 
-            Dim myTag As String = myArray(0)
+            Dim myJahr As String = myArray(0)
             Dim myMonat As String = myArray(1)
-            Dim myJahr As String = myArray(2)
+            Dim myTag As String = myArray(2)
 
             'Ersetzen
             myVal = Replace(myFormat, "MM", myMonat)

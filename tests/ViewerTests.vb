@@ -131,8 +131,8 @@ Public Class ViewerTests
     Public Sub DatenbankHilfenMeldenFehlerUndBleibenInDerEingestelltenDatenbank()
         Programm.Starte()
         Programm.MariaDB()
-        Assert.False(ExeCuteQuery("UPDATE `fehlt` SET `Preis` = 1"))
-        Assert.True(ExeCuteQuery("UPDATE `artikel` SET `Preis` = `Preis` WHERE `Artikel` = 0"))
+        Assert.False(ExecuteQuery("UPDATE `fehlt` SET `Preis` = 1"))
+        Assert.True(ExecuteQuery("UPDATE `artikel` SET `Preis` = `Preis` WHERE `Artikel` = 0"))
         Assert.Equal("`Artikel`, `Bezeichnung`, `Preis`, `Aktiv`, DATE_FORMAT(`Angelegt`,'%d-%m-%Y') as Angelegt", mdlDatabase.Get_All_Fields("artikel"))
     End Sub
 
