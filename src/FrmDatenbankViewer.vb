@@ -563,7 +563,7 @@ Public Class FrmDatenbankViewer
 
                 'get paper size for calculations
                 Dim paperSize As Size = myProject.Regions(0).Paper.Extent.Get()
-                Dim maxContentSize As Single = CSng(paperSize.Width - 15000)
+                Dim maxContentSize As Single = paperSize.Width - 15000
                 'add a ReportContainer
                 Dim rc As New ObjectReportContainer(myProject.Objects)
                 rc.Position.Set(7500, 5000, maxContentSize, paperSize.Height - 10000)
